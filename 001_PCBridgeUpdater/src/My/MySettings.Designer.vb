@@ -44,4 +44,14 @@ Namespace My
             End Get
         End Property
     End Class
+
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute()> _
+    Friend Module MySettingsProperty
+
+        Friend ReadOnly Property Settings() As Global.PCBridge_Updater.My.MySettings
+            Get
+                Return Global.PCBridge_Updater.My.MySettings.Default
+            End Get
+        End Property
+    End Module
 End Namespace
