@@ -80,7 +80,7 @@ Public Class PCBguiTests
             listener.Prefixes.Add("http://127.0.0.1:8091/")
             listener.Start()
             ' refuses the plain request, answers geturl's, which sends a User-Agent
-            Dim server = Threading.Tasks.Task.Run(
+            Threading.Tasks.Task.Run(
                 Sub()
                     For i = 1 To 2
                         Dim context = listener.GetContext()
