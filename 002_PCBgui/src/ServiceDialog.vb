@@ -33,7 +33,7 @@ Public Class ServiceDialog
             Dim resp As System.Net.WebResponse = req.GetResponse()
             Dim sb As New StringBuilder
             sb.Append("")
-            Dim sr As New StreamReader(resp.GetResponseStream, System.Text.Encoding.ASCII)
+            Dim sr As New StreamReader(resp.GetResponseStream, System.Text.Encoding.UTF8)
             Dim line As String = ""
             line = sr.ReadLine()
             While line IsNot Nothing
@@ -111,11 +111,12 @@ Public Class ServiceDialog
                     stuser = sttemp.Split(":")
                     sttemp = pr.ReadLine
                     stpsw = sttemp.Split(":")
+                    pr.Close()
 
 
                 End If
 
-                returning = geturlStatic(url, CStr(stipproxy(1)), CInt(stport(1).ToString.Trim), CStr(stuser(1).ToString.Trim), CStr(stpsw(1).ToString.Trim))
+                returning = geturlStatic(url, CStr(stipproxy(1).ToString.Trim), CInt(stport(1).ToString.Trim), CStr(stuser(1).ToString.Trim), CStr(stpsw(1).ToString.Trim))
 
 
             Catch ex1 As Exception
@@ -141,7 +142,7 @@ Public Class ServiceDialog
             request.Headers.Set("Accept-Language", "en,en-us")
             request.KeepAlive = False
             Dim myProxy As New WebProxy()
-            myProxy = GlobalProxySelection.Select
+            myProxy = New WebProxy(proxyip, port)
             myProxy.Credentials = New System.Net.NetworkCredential(proxylogin, proxypassword)
             request.Proxy = myProxy
 

@@ -96,4 +96,25 @@ Public Class PCBguiTests
         Assert.Equal("NO CONNECTIONhttp://127.0.0.1:1/loginPanel.php?usLogin=YOUR_SERVICE_USER&psLogin=YOUR_SERVICE_PASSWORD",
                      New ServiceDialog().callService("http://127.0.0.1:1", "loginPanel", ""))
     End Sub
+
+    <Fact>
+    Public Sub GeturlStaticGoesThroughTheGivenProxy()
+        Dim proxy As New Sockets.TcpListener(IPAddress.Loopback, 0)
+        proxy.Start()
+        ' the proxy answers with the request line it was sent
+        Threading.Tasks.Task.Run(
+            Sub()
+                Using client = proxy.AcceptTcpClient(), stream = client.GetStream(), reader As New StreamReader(stream)
+                    Dim requestLine = reader.ReadLine()
+                    While reader.ReadLine() <> ""
+                    End While
+                    Dim reply = Text.Encoding.ASCII.GetBytes("HTTP/1.0 200 OK" & vbCrLf & vbCrLf & requestLine)
+                    stream.Write(reply, 0, reply.Length)
+                End Using
+            End Sub)
+        Dim port = CType(proxy.LocalEndpoint, IPEndPoint).Port
+        Assert.Equal("GET http://pcbridge.invalid/loginPanel.php HTTP/1.1",
+                     New ServiceDialog().geturlStatic("http://pcbridge.invalid/loginPanel.php", "127.0.0.1", port, "user", "psw"))
+        proxy.Stop()
+    End Sub
 End Class
