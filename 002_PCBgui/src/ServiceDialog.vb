@@ -141,8 +141,7 @@ Public Class ServiceDialog
             request.Referer = ""
             request.Headers.Set("Accept-Language", "en,en-us")
             request.KeepAlive = False
-            Dim myProxy As New WebProxy()
-            myProxy = New WebProxy(proxyip, port)
+            Dim myProxy As New WebProxy(proxyip, port)
             myProxy.Credentials = New System.Net.NetworkCredential(proxylogin, proxypassword)
             request.Proxy = myProxy
 
