@@ -73,8 +73,7 @@ Public Class ServiceDialog
             request.Headers.Set("Accept-Language", "en,en-us")
             request.KeepAlive = False
 
-            Dim myProxy As New WebProxy()
-            myProxy = GlobalProxySelection.Select
+            Dim myProxy As WebProxy = GlobalProxySelection.Select
             myProxy.Credentials = CredentialCache.DefaultCredentials
             request.Proxy = myProxy
 
