@@ -10,7 +10,7 @@ Public Class LoginPannello
     Private Sub controlPsw()
         Dim ser As New ServiceDialog()
         Dim risp As String
-        Dim params As String = "psw=" & Me.TextBox1.Text.ToString.Trim
+        Dim params As String = "psw=" & Me.TextBox1.Text.Trim
         risp = CStr(ser.callService(Start.config.getServiceWeb, "loginPanel", params))
         If risp.Contains("OK") Then
             MsgBox("Password Ok!", , "PCBridge")

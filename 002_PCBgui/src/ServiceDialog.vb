@@ -115,7 +115,7 @@ Public Class ServiceDialog
 
                 End If
 
-                returning = geturlStatic(url, CStr(stipproxy(1).ToString.Trim), CInt(stport(1).ToString.Trim), CStr(stuser(1).ToString.Trim), CStr(stpsw(1).ToString.Trim))
+                returning = geturlStatic(url, stipproxy(1).Trim, CInt(stport(1).Trim), stuser(1).Trim, stpsw(1).Trim)
 
 
             Catch ex1 As Exception
