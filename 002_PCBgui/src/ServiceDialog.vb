@@ -32,10 +32,8 @@ Public Class ServiceDialog
             fullUrl = server & "/" + action + ".php?" + params
             Dim resp As System.Net.WebResponse = req.GetResponse()
             Dim sb As New StringBuilder
-            sb.Append("")
             Dim sr As New StreamReader(resp.GetResponseStream, System.Text.Encoding.UTF8)
-            Dim line As String = ""
-            line = sr.ReadLine()
+            Dim line As String = sr.ReadLine()
             While line IsNot Nothing
                 sb.Append(line + vbNewLine)
                 line = sr.ReadLine()
