@@ -2,10 +2,7 @@
 Imports System
 Imports System.IO
 Imports System.Net
-Imports System.Security.Cryptography.X509Certificates
 Imports Microsoft.VisualBasic
-Imports System.Security.AccessControl
-Imports System.Net.WebProxy
 Imports System.Text
 
 #End Region
